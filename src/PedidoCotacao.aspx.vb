@@ -63,7 +63,7 @@ Partial Class PedidoCotacao
             pedido.CodigoPostalDestino = txtCodigoPostalDestino.Text
             pedido.LocalidadeDestino = txtLocalidadeDestino.Text
             pedido.TipoPacote = cboTipo.SelectedValue
-            pedido.TipoPacoteNome = cboTipo.Text
+            pedido.TipoPacoteNome = cboTipo.SelectedItem.Text
 
             Decimal.TryParse(txtCOD.ToString, pedido.CODValor)
 
@@ -151,7 +151,7 @@ Partial Class PedidoCotacao
 
         If Cache("TiposVolume") Is Nothing Then
 
-            Cache("TiposVolume") = Recolhas.getTiposVolume
+            Cache("TiposVolume") = BLL.Recolhas.getTiposVolume
 
         End If
 

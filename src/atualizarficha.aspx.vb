@@ -87,6 +87,7 @@ Partial Class cliente_atualizarficha
             dataitem = DirectCast(Session("User"), Classes.clsUtilizadores)
             ' Personalização do User (configurações default)
             If Not dataitem Is Nothing Then
+                Me.txtPais.SelectedValue = dataitem.Pais
                 Me.txtNome.Text = dataitem.Nome
                 Me.txtContacto.Text = dataitem.Contacto
                 Me.txtTelefone.Text = dataitem.Telefone

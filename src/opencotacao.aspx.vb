@@ -16,7 +16,7 @@ Partial Class cliente_opencotacao
             ' FirstOrDefault gives Nothing when no quoted service matches the request value; the
             ' address labels below are still filled then.
             Dim servico = lista.Where(Function(x) x.Servico = Request("Servico").ToString).FirstOrDefault
-            Dim pedido = CType(Session("PedidoAtual"), PedidoCotacao)
+            Dim pedido = CType(Session("PedidoAtual"), Classes.PedidoCotacao)
 
             lblPaisOrigem.Text = pedido.PaisOrigemNome
             lblCodigoPostalOrigem.Text = pedido.CodigoPostalOrigem

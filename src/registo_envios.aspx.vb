@@ -507,7 +507,7 @@ Partial Class cliente_registo_envios
         'END cambios
         umaCarta_Porte.ReferenciaCliente = txtReferenciaCliente.Text
         umaCarta_Porte.Total_Pacotes = txtN_Pacotes.Text
-        umaCarta_Porte.Tipo_Destinatario = rbTipoDestinatario.SelectedItem.ToString
+        umaCarta_Porte.Tipo_Destinatario = rbTipoDestinatario.SelectedValue
 
         umaCarta_Porte.Contra_Reembolso = cbContraReembolso.Checked
 

@@ -1,0 +1,27 @@
+Namespace Classes
+
+<Serializable>
+Public Class PedidoCotacao
+    Public Property Cliente As String = ""
+    Public Property PaisOrigem As String = ""
+    Public Property PaisOrigemNome As String = ""
+    Public Property CodigoPostalOrigem As String = ""
+    Public Property LocalidadeOrigem As String = ""
+    Public Property PaisDestino As String = ""
+    Public Property PaisDestinoNome As String = ""
+    Public Property CodigoPostalDestino As String = ""
+    Public Property LocalidadeDestino As String = ""
+    Public Property TipoPacote As String = ""
+    Public Property TipoPacoteNome As String = ""
+    Public Property CODValor As Decimal
+    Public Property COD As Boolean
+    Public Property SeguroValor As Decimal
+    Public Property Seguro As Boolean
+    Public Property DAC As Boolean
+    Public Property EntregaParticulares As Boolean
+    Public Property EntregaSabado As Boolean
+    Public Property SaidaSabado As Boolean
+    Public Property Volumes As New List(Of PedidoCotacaoVolume)
+End Class
+
+End Namespace

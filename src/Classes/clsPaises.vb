@@ -1,0 +1,10 @@
+Namespace Classes
+
+<Serializable>
+Public Class clsPaises
+    Public Property Pais As String = ""
+    Public Property Nome As String = ""
+    Public Property UE As Boolean
+End Class
+
+End Namespace

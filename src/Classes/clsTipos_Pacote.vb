@@ -1,0 +1,9 @@
+Namespace Classes
+
+<Serializable>
+Public Class clsTipos_Pacote
+    Public Property Pacote As String = ""
+    Public Property Descricao As String = ""
+End Class
+
+End Namespace

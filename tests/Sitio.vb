@@ -1,0 +1,113 @@
+Imports System.Net
+Imports System.Text
+Imports System.Text.RegularExpressions
+
+''' <summary>
+''' A browser for the tests: gets pages of the site on 127.0.0.1 and posts their form back with every
+''' field the browser would send (hidden fields such as __VIEWSTATE, text boxes, checked boxes and
+''' selected options), changed by the values the test gives.
+''' </summary>
+Public Class Sitio
+    Public Shared ReadOnly Base As String = "http://127.0.0.1:" & If(Environment.GetEnvironmentVariable("PORT"), "8080") & "/"
+    Public ReadOnly Cookies As New CookieContainer
+    Public Property Html As String = ""
+    Public Property Url As String = ""
+    Public Property ContentType As String = ""
+    Public Property Bytes As Byte()
+
+    ''' <summary>A browser signed in with the seeded account, past the terms page.</summary>
+    Public Shared Function Entrar(Optional utilizador As String = "demo", Optional password As String = "demo123") As Sitio
+        Dim s As New Sitio
+        s.Get("default.aspx")
+        s.Post("btnEntrar", New Dictionary(Of String, String) From {{"txtUtilizador", utilizador}, {"txtPassword", password}})
+        Return s
+    End Function
+
+    Public Function [Get](caminho As String) As String
+        Return Pedir(If(caminho.StartsWith("http"), caminho, Base & caminho), Nothing)
+    End Function
+
+    ''' <summary>Posts the current page's form, as a click on the button (or a change of the control
+    ''' named in __EVENTTARGET when botao is Nothing).</summary>
+    Public Function Post(botao As String, Optional valores As Dictionary(Of String, String) = Nothing,
+                         Optional eventTarget As String = "") As String
+        Dim dados = Me.Campos()
+        dados("__EVENTTARGET") = eventTarget
+        If Not dados.ContainsKey("__EVENTARGUMENT") Then dados("__EVENTARGUMENT") = ""
+        If valores IsNot Nothing Then
+            For Each kv In valores
+                dados(Nome(kv.Key)) = kv.Value
+            Next
+        End If
+        If botao IsNot Nothing Then dados(Nome(botao)) = "x"
+        Dim acao = Regex.Match(Html, "<form[^>]*action=""([^""]*)""").Groups(1).Value
+        Return Pedir(New Uri(New Uri(Url), WebUtility.HtmlDecode(acao)).ToString(),
+                     String.Join("&", dados.Select(Function(kv) Uri.EscapeDataString(kv.Key) & "=" & Uri.EscapeDataString(kv.Value))))
+    End Function
+
+    ''' <summary>The full name of a control whose name ends with the given id (as "ctl00$MainContent$txtNome").</summary>
+    Public Function Nome(id As String) As String
+        If id.Contains("$") Then Return id
+        Dim m = Regex.Match(Html, "name=""([^""]*\$" & Regex.Escape(id) & ")""")
+        Return If(m.Success, m.Groups(1).Value, id)
+    End Function
+
+    ''' <summary>The fields that a browser would post for the current page.</summary>
+    Public Function Campos() As Dictionary(Of String, String)
+        Dim d As New Dictionary(Of String, String)
+        For Each m As Match In Regex.Matches(Html, "<input\b[^>]*>", RegexOptions.IgnoreCase)
+            Dim tag = m.Value
+            Dim n = Atributo(tag, "name"), tipo = Atributo(tag, "type").ToLower()
+            If n = "" OrElse tipo = "submit" OrElse tipo = "image" OrElse tipo = "button" Then Continue For
+            If (tipo = "checkbox" OrElse tipo = "radio") Then
+                If Not tag.Contains("checked") Then Continue For
+                d(n) = If(tag.Contains("value="), Atributo(tag, "value"), "on")
+            Else
+                d(n) = Atributo(tag, "value")
+            End If
+        Next
+        For Each m As Match In Regex.Matches(Html, "<select\b[^>]*name=""([^""]*)""[^>]*>(.*?)</select>", RegexOptions.Singleline)
+            Dim opcoes = Regex.Matches(m.Groups(2).Value, "<option\b[^>]*>")
+            If opcoes.Count = 0 Then Continue For
+            Dim escolhida = opcoes.Cast(Of Match).FirstOrDefault(Function(o) o.Value.Contains("selected"))
+            d(WebUtility.HtmlDecode(m.Groups(1).Value)) = Atributo(If(escolhida, opcoes(0)).Value, "value")
+        Next
+        For Each m As Match In Regex.Matches(Html, "<textarea\b[^>]*name=""([^""]*)""[^>]*>(.*?)</textarea>", RegexOptions.Singleline)
+            d(WebUtility.HtmlDecode(m.Groups(1).Value)) = WebUtility.HtmlDecode(m.Groups(2).Value.TrimStart(ChrW(13), ChrW(10)))
+        Next
+        Return d
+    End Function
+
+    Private Shared Function Atributo(tag As String, nome As String) As String
+        Dim m = Regex.Match(tag, "\b" & nome & "=""([^""]*)""", RegexOptions.IgnoreCase)
+        Return If(m.Success, WebUtility.HtmlDecode(m.Groups(1).Value), "")
+    End Function
+
+    Private Function Pedir(endereco As String, corpo As String) As String
+        Dim req = CType(WebRequest.Create(endereco), HttpWebRequest)
+        req.CookieContainer = Cookies
+        req.AllowAutoRedirect = True
+        If corpo IsNot Nothing Then
+            req.Method = "POST"
+            req.ContentType = "application/x-www-form-urlencoded"
+            Dim b = Encoding.UTF8.GetBytes(corpo)
+            Using st = req.GetRequestStream()
+                st.Write(b, 0, b.Length)
+            End Using
+        End If
+        Dim resp As HttpWebResponse
+        Try
+            resp = CType(req.GetResponse(), HttpWebResponse)
+        Catch ex As WebException When ex.Response IsNot Nothing
+            resp = CType(ex.Response, HttpWebResponse)
+        End Try
+        Using r = resp, ms As New IO.MemoryStream
+            r.GetResponseStream().CopyTo(ms)
+            Bytes = ms.ToArray()
+            Url = resp.ResponseUri.ToString()
+            ContentType = resp.ContentType
+        End Using
+        Html = Encoding.UTF8.GetString(Bytes)
+        Return Html
+    End Function
+End Class
