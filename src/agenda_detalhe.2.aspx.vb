@@ -5,12 +5,15 @@ Public Class cliente_agenda
 
     Protected WithEvents btnInserir As Global.System.Web.UI.WebControls.Button
     Protected WithEvents btnImportar As Global.System.Web.UI.WebControls.Button
+    Protected WithEvents dgListagem As Global.System.Web.UI.WebControls.GridView
 
     ''' <summary>
     ''' The master page must contain lblTitulo, or FindControl returns Nothing and the assignment
     ''' throws.
     ''' </summary>
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        dgListagem.DataSource = BLL.bllEnderecos.Lista(CType(Session("User"), Classes.clsUtilizadores).Username)
+        dgListagem.DataBind()
 
         If Not Page.IsPostBack Then
             Dim lbl As Label = Me.Master.FindControl("lblTitulo")

@@ -45,10 +45,10 @@ Public Class Sitio
                      String.Join("&", dados.Select(Function(kv) Uri.EscapeDataString(kv.Key) & "=" & Uri.EscapeDataString(kv.Value))))
     End Function
 
-    ''' <summary>The full name of a control whose name ends with the given id (as "ctl00$MainContent$txtNome").</summary>
+    ''' <summary>The full name of the control whose name ends with the given id ("txtNome" or "txtPeso$txt"
+    ''' for "ctl00$MainContent$txtNome" or "ctl00$MainContent$txtPeso$txt").</summary>
     Public Function Nome(id As String) As String
-        If id.Contains("$") Then Return id
-        Dim m = Regex.Match(Html, "name=""([^""]*\$" & Regex.Escape(id) & ")""")
+        Dim m = Regex.Match(Html, "name=""((?:[^""]*\$)?" & Regex.Escape(id) & ")""")
         Return If(m.Success, m.Groups(1).Value, id)
     End Function
 
