@@ -30,12 +30,24 @@ Partial Public Class bllUtilizadores
         Return u
     End Function
 
+    ''' <summary>True when the old hash matched and the row changed.</summary>
     Public Shared Function Alterar_Password(username As String, hashAntigo As String, hashNovo As String) As Boolean
-        Throw New NotImplementedException()
+        Return Db.Executar("UPDATE utilizadores SET password = @p2 WHERE username = @p0 AND password = @p1",
+                           username, hashAntigo, hashNovo) = 1
     End Function
 
+    ''' <summary>Throws naming the missing required fields (those atualizarficha marks required); else saves
+    ''' the profile and clears atualizar_dados.</summary>
     Public Shared Sub ValidarFicha(u As clsUtilizadores)
-        Throw New NotImplementedException()
+        Dim obrigatorios = {Tuple.Create("Nome", u.Nome), Tuple.Create("Morada", u.Morada), Tuple.Create("País", u.Pais),
+                            Tuple.Create("Código Postal", u.Codigo_Postal), Tuple.Create("Localidade", u.Localidade)}
+        Dim faltam = obrigatorios.Where(Function(c) String.IsNullOrWhiteSpace(c.Item2)).Select(Function(c) c.Item1).ToList()
+        If faltam.Count > 0 Then Throw New Exception("Preencha os campos obrigatórios: " & String.Join(", ", faltam) & ".")
+        Db.Executar("UPDATE utilizadores SET nome = @p1, contacto = @p2, telefone = @p3, morada = @p4, codigo_postal = @p5, " &
+                    "localidade = @p6, email = @p7, pais = @p8, particular = @p9, notificacao_sms = @p10, " &
+                    "notificacao_email = @p11, notificacao_telefone = @p12, atualizar_dados = false WHERE username = @p0",
+                    u.Username, u.Nome, u.Contacto, u.Telefone, u.Morada, u.Codigo_Postal,
+                    u.Localidade, u.Email, u.Pais, u.Particular, u.NotificacaoSMS, u.NotificacaoEmail, u.NotificacaoTelefone)
     End Sub
 
     ''' <summary>The terms the user has not accepted yet, by versao; Nothing when none.</summary>
@@ -56,8 +68,9 @@ Partial Public Class bllUtilizadores
             .TextoAceitacao = r("texto_aceitacao"), .ForcaAceitacao = r("forca_aceitacao")}).ToList()
     End Function
 
+    ''' <summary>Records the acceptance; accepting the same term again changes nothing.</summary>
     Public Shared Sub AceitarTermoEAlerta(username As String, versao As Integer)
-        Throw New NotImplementedException()
+        Db.Executar("INSERT INTO termos_aceites (username, versao) VALUES (@p0, @p1) ON CONFLICT DO NOTHING", username, versao)
     End Sub
 
 End Class
