@@ -29,7 +29,7 @@ Public Class clsCartas_Porte
     Public Property Contra_Reembolso As Boolean
     Public Property Valor As Decimal
     Public Property ReferenciaCliente As String = ""
-    Public Property Data As Date?
+    Public Property Data As Date
     Public Property Estado As String = ""
     Public Property Empresa_Externa As String = ""
     Public Property Num_Carta_Porte_Ext As String = ""
