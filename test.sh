@@ -12,4 +12,6 @@ for i in $(seq 1 600); do
   sleep 1
 done
 curl -s -o /dev/null "http://127.0.0.1:$PORT/default.aspx" || { cat .run-start.log; exit 1; }
-dotnet test tests/App.Tests.vbproj -nologo "$@"
+dotnet test tests/App.Tests.vbproj -nologo "$@" 2>&1 | tee .run-test.log
+# the closing line in the plain form: N passed, N failed
+sed -n 's/.*Failed: *\([0-9]*\), Passed: *\([0-9]*\),.*/\2 passed, \1 failed/p' .run-test.log
