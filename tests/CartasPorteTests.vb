@@ -6,12 +6,10 @@ Public Class CartasPorteTests
 
     ''' <summary>A client user of this test (password demo123, terms accepted), deleted with its notes by Dispose.</summary>
     Private NotInheritable Class Cliente
-        Implements IDisposable
-        Public ReadOnly Nome As String = "t6_" & Guid.NewGuid().ToString("N").Substring(0, 10)
+        Inherits ContaTeste
 
         Public Sub New()
-            Db.Executar("INSERT INTO utilizadores (username, password, nome) SELECT @p0, password, 'Cliente de teste' FROM utilizadores WHERE username = 'demo'", Nome)
-            Db.Executar("INSERT INTO termos_aceites (username, versao) SELECT @p0, versao FROM termos_alertas", Nome)
+            MyBase.New("t6_", {"nome", "Cliente de teste"})
         End Sub
 
         Public Function Nova(Optional nPacotes As Integer = 2) As clsCartas_Porte
@@ -23,17 +21,6 @@ Public Class CartasPorteTests
             bllCartas_Porte.Inserir(cp, TipoEtiqueta.EtiquetaOficialUPS)
             Return cp
         End Function
-
-        Public Function Entrar() As Sitio
-            Return Sitio.Entrar(Nome, "demo123")
-        End Function
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Db.Executar("DELETE FROM cartas_porte WHERE utilizador = @p0 OR cliente = @p0", Nome)
-            Db.Executar("DELETE FROM termos_aceites WHERE username = @p0", Nome)
-            Db.Executar("DELETE FROM contas_terceiros WHERE username = @p0", Nome)
-            Db.Executar("DELETE FROM utilizadores WHERE username = @p0", Nome)
-        End Sub
     End Class
 
     Private Shared Function Codigo(cp As clsCartas_Porte) As String

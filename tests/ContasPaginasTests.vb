@@ -1,40 +1,31 @@
 Imports DAL
+Imports Sitio
 
 ''' <summary>The account pages (registo, termos, termos_alertas, alterar_password, atualizarficha) and the
 ''' rules under them. Each test works on its own account, deleted afterwards.</summary>
 Public Class ContasPaginasTests
     Implements IDisposable
 
-    Private ReadOnly Conta As String = "t" & Guid.NewGuid().ToString("N").Substring(0, 12)
+    Private Conta As ContaTeste
 
     ''' <summary>Creates the account (password "pw1"), with every term accepted unless pendentes.</summary>
     Private Sub Criar(Optional pendentes As Boolean = False, Optional atualizar As Boolean = False)
-        Db.Executar("INSERT INTO utilizadores (username, password, nome, morada, codigo_postal, localidade, atualizar_dados) " &
-                    "VALUES (@p0, @p1, 'Conta Teste', 'Rua A', '1000-001', 'Lisboa', @p2)", Conta, Seguranca.Hash("pw1", "SHA"), atualizar)
-        If Not pendentes Then Db.Executar("INSERT INTO termos_aceites (username, versao) SELECT @p0, versao FROM termos_alertas", Conta)
+        Conta = New ContaTeste("t", {"nome", "Conta Teste", "morada", "Rua A", "codigo_postal", "1000-001", "localidade", "Lisboa",
+                                    "atualizar_dados", atualizar}, password:="pw1", termos:=Not pendentes)
     End Sub
 
     Private Function Entrar(Optional pendentes As Boolean = False, Optional atualizar As Boolean = False) As Sitio
         Criar(pendentes, atualizar)
-        Return Sitio.Entrar(Conta, "pw1")
-    End Function
-
-    Private Shared Function D(ParamArray pares() As String) As Dictionary(Of String, String)
-        Dim r As New Dictionary(Of String, String)
-        For i = 0 To pares.Length - 1 Step 2
-            r(pares(i)) = pares(i + 1)
-        Next
-        Return r
+        Return Conta.Entrar()
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Db.Executar("DELETE FROM termos_aceites WHERE username = @p0", Conta)
-        Db.Executar("DELETE FROM utilizadores WHERE username = @p0", Conta)
+        Conta?.Dispose()
     End Sub
 
     <Fact>
     Public Sub Registo_anonimo_guarda_o_pedido_e_recusa_NIF_repetido_ou_campo_em_falta()
-        Dim nif = Conta.Substring(1, 9)
+        Dim nif = Guid.NewGuid().ToString("N").Substring(0, 9)
         Try
             Dim s As New Sitio
             s.Get("cliente/registo.aspx")
@@ -67,10 +58,10 @@ Public Class ContasPaginasTests
 
         s.Post("btnAceitar")
         Assert.Contains("Não aceitou as condições!", s.Html)
-        Assert.Equal(2, bllUtilizadores.TermosPendentes(Conta).Count)
+        Assert.Equal(2, bllUtilizadores.TermosPendentes(Conta.Nome).Count)
 
         s.Post("btnAceitar", D("cbConfirmo", "on"))
-        Assert.Equal(2, bllUtilizadores.TermosPendentes(Conta).Single().Versao)
+        Assert.Equal(2, bllUtilizadores.TermosPendentes(Conta.Nome).Single().Versao)
         s.Get("cliente/termos.aspx")
         Assert.Contains("Novas regras de embalagem", s.Html)
     End Sub
@@ -78,11 +69,11 @@ Public Class ContasPaginasTests
     <Fact>
     Public Sub Aceitar_duas_vezes_nao_falha_e_sem_pendentes_da_Nothing()
         Criar(pendentes:=True)
-        bllUtilizadores.AceitarTermoEAlerta(Conta, 1)
-        bllUtilizadores.AceitarTermoEAlerta(Conta, 1)
-        Assert.Equal({2}, bllUtilizadores.TermosPendentes(Conta).Select(Function(t) t.Versao))
-        bllUtilizadores.AceitarTermoEAlerta(Conta, 2)
-        Assert.Null(bllUtilizadores.TermosPendentes(Conta))
+        bllUtilizadores.AceitarTermoEAlerta(Conta.Nome, 1)
+        bllUtilizadores.AceitarTermoEAlerta(Conta.Nome, 1)
+        Assert.Equal({2}, bllUtilizadores.TermosPendentes(Conta.Nome).Select(Function(t) t.Versao))
+        bllUtilizadores.AceitarTermoEAlerta(Conta.Nome, 2)
+        Assert.Null(bllUtilizadores.TermosPendentes(Conta.Nome))
     End Sub
 
     <Fact>
@@ -104,12 +95,12 @@ Public Class ContasPaginasTests
         Assert.Contains("A nova password não é igual à confirmação!", s.Html)
         s.Post("btnGravar", D("txtPassword_Antiga", "errada", "txtPassword_Nova", "pw2", "txtConfirmacao", "pw2"))
         Assert.Contains("Erro ao alterar a password!", s.Html)
-        Assert.True(bllUtilizadores.Login(Conta, Seguranca.Hash("pw1", "SHA")))
+        Assert.True(bllUtilizadores.Login(Conta.Nome, Seguranca.Hash("pw1", "SHA")))
 
         s.Post("btnGravar", D("txtPassword_Antiga", "pw1", "txtPassword_Nova", "pw2", "txtConfirmacao", "pw2"))
         Assert.Contains("Password alterada com sucesso!", s.Html)
-        Assert.Contains("Utilizador ou password inválidos.", Sitio.Entrar(Conta, "pw1").Html)
-        Assert.Contains("/cliente/", Sitio.Entrar(Conta, "pw2").Url)
+        Assert.Contains("Utilizador ou password inválidos.", Sitio.Entrar(Conta.Nome, "pw1").Html)
+        Assert.Contains("/cliente/", Sitio.Entrar(Conta.Nome, "pw2").Url)
     End Sub
 
     <Fact>
@@ -128,11 +119,11 @@ Public Class ContasPaginasTests
 
         s.Post("btnGravar", D("txtNome", ""))
         Assert.Contains("Preencha os campos obrigatórios: Nome.", s.Html)
-        Assert.Equal("Conta Teste", Db.Valor("SELECT nome FROM utilizadores WHERE username = @p0", Conta))
+        Assert.Equal("Conta Teste", Db.Valor("SELECT nome FROM utilizadores WHERE username = @p0", Conta.Nome))
 
         s.Post("btnGravar", D("txtNome", "Nome Novo"))
         Assert.EndsWith("/cliente/termos_alertas.aspx", s.Url)
-        Dim u = bllUtilizadores.FichaCompleta(Conta)
+        Dim u = bllUtilizadores.FichaCompleta(Conta.Nome)
         Assert.Equal({"Nome Novo", "3000-001", "Coimbra"}, {u.Nome, u.Codigo_Postal, u.Localidade})
         Assert.False(u.AtualizarDados)
     End Sub

@@ -6,20 +6,11 @@ Public Class CotacoesTests
 
     ''' <summary>A client user of this test (password demo123, terms accepted, an own table for N24 when asked).</summary>
     Private NotInheritable Class Cliente
-        Implements IDisposable
-        Public ReadOnly Nome As String = "t7_" & Guid.NewGuid().ToString("N").Substring(0, 10)
+        Inherits ContaTeste
 
         Public Sub New(Optional tabelaPropria As Boolean = False)
-            Db.Executar("INSERT INTO utilizadores (username, password, nome, pais, codigo_postal, localidade) " &
-                        "SELECT @p0, password, 'Cliente de teste', 'PT', '1000-001', 'Lisboa' FROM utilizadores WHERE username = 'demo'", Nome)
-            Db.Executar("INSERT INTO termos_aceites (username, versao) SELECT @p0, versao FROM termos_alertas", Nome)
+            MyBase.New("t7_", {"nome", "Cliente de teste", "pais", "PT", "codigo_postal", "1000-001", "localidade", "Lisboa"})
             If tabelaPropria Then Db.Executar("INSERT INTO precos (servico, cliente, pais_destino, peso_max, valor) VALUES ('N24', @p0, 'PT', 10, 7)", Nome)
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Db.Executar("DELETE FROM precos WHERE cliente = @p0", Nome)
-            Db.Executar("DELETE FROM termos_aceites WHERE username = @p0", Nome)
-            Db.Executar("DELETE FROM utilizadores WHERE username = @p0", Nome)
         End Sub
     End Class
 
@@ -82,7 +73,7 @@ Public Class CotacoesTests
     <Fact>
     Public Sub Pagina_cotacao_lista_um_servico_por_linha_e_recusa_peso_invalido()
         Using c As New Cliente
-            Dim s = Sitio.Entrar(c.Nome, "demo123")
+            Dim s = c.Entrar()
             s.Get("cliente/cotacao.aspx")
             s.Post("btnGravar", New Dictionary(Of String, String) From {{"txtPeso", "2"}})
             Assert.Contains("Nacional 24 Horas", s.Html)
@@ -97,7 +88,7 @@ Public Class CotacoesTests
     <Fact>
     Public Sub Pagina_pedido_de_cotacao_separa_os_servicos_sem_tabela_e_mostra_o_escolhido()
         Using c As New Cliente(tabelaPropria:=True)
-            Dim s = Sitio.Entrar(c.Nome, "demo123")
+            Dim s = c.Entrar()
             s.Get("cliente/pedidocotacao.aspx")
             s.Post("btnCalcular")
             Assert.Contains("Tem de descrever a mercadoria a enviar.", s.Html)
@@ -116,7 +107,7 @@ Public Class CotacoesTests
     <Fact>
     Public Sub Popup_da_cotacao_mostra_pedido_extras_e_valores()
         Using c As New Cliente(tabelaPropria:=True)
-            Dim s = Sitio.Entrar(c.Nome, "demo123")
+            Dim s = c.Entrar()
             s.Get("cliente/pedidocotacao.aspx")
             s.Post("btnAdicionar", New Dictionary(Of String, String) From {{"txtNVolumes", "1"}, {"txtPeso$txt", "2"}})
             s.Post("btnCalcular", New Dictionary(Of String, String) From {{"cbEntregaParticulares", "on"}})

@@ -6,17 +6,10 @@ Imports DAL
 Public Class EnderecosTests
     Implements IDisposable
 
-    Private ReadOnly User As String = "agenda_" & Guid.NewGuid().ToString("N").Substring(0, 12)
-
-    Public Sub New()
-        Db.Executar("INSERT INTO utilizadores (username, password, nome) VALUES (@p0, @p1, 'Teste Agenda')", User, Seguranca.Hash("demo123", "SHA"))
-        Db.Executar("INSERT INTO termos_aceites (username, versao) SELECT @p0, versao FROM termos_alertas", User)
-    End Sub
+    Private ReadOnly Conta As New ContaTeste("agenda_", {"nome", "Teste Agenda"}), User As String = Conta.Nome
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Db.Executar("DELETE FROM enderecos WHERE username = @p0", User)
-        Db.Executar("DELETE FROM termos_aceites WHERE username = @p0", User)
-        Db.Executar("DELETE FROM utilizadores WHERE username = @p0", User)
+        Conta.Dispose()
     End Sub
 
     Private Function Contacto(nome As String, Optional pais As String = "PT") As clsEnderecos
@@ -24,15 +17,11 @@ Public Class EnderecosTests
             .CodigoPostal = "1000-001", .Cidade = "Lisboa", .Pais = pais}
     End Function
 
-    Private Function Entrar() As Sitio
-        Return Sitio.Entrar(User, "demo123")
-    End Function
-
     <Fact>
     Public Sub A_lista_mostra_os_contactos_com_ligacao_ao_detalhe()
         Dim c = Contacto("Zé Lista")
         bllEnderecos.Inserir(c)
-        Dim s = Entrar()
+        Dim s = Conta.Entrar()
         Dim html = WebUtility.HtmlDecode(s.Get("cliente/agenda.aspx"))
         Assert.Contains("Lista de Endereços", html)
         Assert.Contains("Zé Lista", html)
@@ -42,7 +31,7 @@ Public Class EnderecosTests
 
     <Fact>
     Public Sub O_detalhe_insere_um_contacto_e_depois_altera_o()
-        Dim s = Entrar()
+        Dim s = Conta.Entrar()
         s.Get("cliente/agenda_detalhe.aspx")
         s.Post(Nothing, New Dictionary(Of String, String) From {{"txtCP", "2780"}}, eventTarget:=s.Nome("txtCP"))
         Assert.Contains("Paço de Arcos (2780-005)", WebUtility.HtmlDecode(s.Html))
@@ -70,7 +59,7 @@ Public Class EnderecosTests
     <Fact>
     Public Sub A_importacao_carrega_as_linhas_boas_e_lista_as_outras_com_o_motivo()
         bllEnderecos.Inserir(Contacto("Antigo"))
-        Dim s = Entrar()
+        Dim s = Conta.Entrar()
         s.Get("cliente/importaragenda.aspx")
         Dim linhas = String.Join(vbCrLf, {
             "I1;Imp Um;Rui;Rua 1;;4000-001;Porto;PT;22;a@b.pt;",
@@ -91,7 +80,7 @@ Public Class EnderecosTests
     Public Sub A_escolha_de_contacto_passa_o_id_ao_campo_da_janela_que_a_abriu()
         Dim c = Contacto("Escolhido")
         bllEnderecos.Inserir(c)
-        Dim s = Entrar()
+        Dim s = Conta.Entrar()
         s.Get("cliente/escolha_contacto.aspx?controlID=txtIDDestino&isPostBack=true")
         Assert.Contains("Escolhido", s.Html)
         Assert.Contains("window.opener.SetControlValue('txtIDDestino','" & c.ID_Endereco & "'", WebUtility.HtmlDecode(s.Html))

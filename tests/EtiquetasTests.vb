@@ -5,7 +5,6 @@ Imports PdfSharpCore.Pdf
 Imports PdfSharpCore.Pdf.Content
 Imports PdfSharpCore.Pdf.Content.Objects
 Imports PdfSharpCore.Pdf.IO
-Imports DAL
 
 ''' <summary>
 ''' The label PDFs of consignment notes and the page that serves them: through cp_abertas' label commands for a
@@ -61,16 +60,14 @@ Public Class EtiquetasTests
 
     <Fact>
     Public Sub As_etiquetas_das_abertas_abrem_um_PDF_por_volume_na_fita_e_numa_folha_A4_a_partir_da_posicao_5()
-        Dim nome = "t56_" & Guid.NewGuid().ToString("N").Substring(0, 10)
-        Db.Executar("INSERT INTO utilizadores (username, password, nome) SELECT @p0, password, 'Cliente de teste' FROM utilizadores WHERE username = 'demo'", nome)
-        Db.Executar("INSERT INTO termos_aceites (username, versao) SELECT @p0, versao FROM termos_alertas", nome)
-        Try
+        Using conta As New ContaTeste("t56_", {"nome", "Cliente de teste"})
+            Dim nome = conta.Nome
             Dim cp = Carta(2.5D, 1.25D)
             cp.ID = "" : cp.Utilizador = nome : cp.Cliente = nome
             bllCartas_Porte.Inserir(cp, TipoEtiqueta.EtiquetaOficialUPS)
             Dim codigo = cp.Validacao & "-" & cp.Serie & "-" & cp.Carta_Porte
 
-            Dim s = Sitio.Entrar(nome, "demo123")
+            Dim s = conta.Entrar()
             s.Get("cliente/cp_abertas.aspx")
             Dim alvo = Regex.Match(s.Html, Regex.Escape(codigo) & ".*?__doPostBack\((?:'|&#39;)([^'&]*lbEtiquetas)", RegexOptions.Singleline)
             Assert.True(alvo.Success, "A nota não aparece nas abertas com o comando Etiquetas.")
@@ -114,11 +111,7 @@ Public Class EtiquetasTests
             Using doc = Abrir(porNumero.PDF)
                 Assert.Equal(2, doc.PageCount)
             End Using
-        Finally
-            Db.Executar("DELETE FROM cartas_porte WHERE utilizador = @p0 OR cliente = @p0", nome)
-            Db.Executar("DELETE FROM termos_aceites WHERE username = @p0", nome)
-            Db.Executar("DELETE FROM utilizadores WHERE username = @p0", nome)
-        End Try
+        End Using
     End Sub
 
     <Fact>

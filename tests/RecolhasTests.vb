@@ -3,22 +3,14 @@
 Public Class RecolhasTests
     Implements IDisposable
 
-    Private ReadOnly Utilizador As String = "rec_" & Guid.NewGuid().ToString("N").Substring(0, 12)
-
-    Public Sub New()
-        DAL.Db.Executar("INSERT INTO utilizadores (username, password, hora_limite_recolha) VALUES (@p0, @p1, '00:00')",
-                        Utilizador, DAL.Seguranca.Hash("teste123", "SHA"))
-        DAL.Db.Executar("INSERT INTO termos_aceites (username, versao) SELECT @p0, versao FROM termos_alertas", Utilizador)
-    End Sub
+    Private ReadOnly Conta As New ContaTeste("rec_", {"hora_limite_recolha", TimeSpan.Zero}), Utilizador As String = Conta.Nome
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        DAL.Db.Executar("DELETE FROM recolhas WHERE cliente = @p0", Utilizador)
-        DAL.Db.Executar("DELETE FROM termos_aceites WHERE username = @p0", Utilizador)
-        DAL.Db.Executar("DELETE FROM utilizadores WHERE username = @p0", Utilizador)
+        Conta.Dispose()
     End Sub
 
     Private Function Abrir() As Sitio
-        Dim s = Sitio.Entrar(Utilizador, "teste123")
+        Dim s = Conta.Entrar()
         s.Get("cliente/Recolhas.aspx")
         Return s
     End Function

@@ -1,45 +1,20 @@
 Imports System.Text.RegularExpressions
 Imports DAL
-
-''' <summary>A copy of the demo account (profile, third-party accounts, contacts) with every term accepted, so that
-''' the wizard is reached without touching demo's pending term; deleted with its notes at the end.</summary>
-Public NotInheritable Class ContaRegistoEnvios
-    Implements IDisposable
-    Public ReadOnly Nome As String = "re_" & Guid.NewGuid().ToString("N").Substring(0, 10)
-
-    Public Sub New()
-        Db.Executar("INSERT INTO utilizadores SELECT (jsonb_populate_record(u, jsonb_build_object('username', @p0::text))).* FROM utilizadores u WHERE username = 'demo'", Nome)
-        Db.Executar("INSERT INTO contas_terceiros (username, conta) SELECT @p0, conta FROM contas_terceiros WHERE username = 'demo'", Nome)
-        Db.Executar("INSERT INTO termos_aceites (username, versao) SELECT @p0, versao FROM termos_alertas", Nome)
-        Db.Executar("INSERT INTO enderecos SELECT (jsonb_populate_record(e, jsonb_build_object('username', @p0::text, 'id', gen_random_uuid()))).* FROM enderecos e WHERE username = 'demo'", Nome)
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        For Each tabela In {"cartas_porte WHERE utilizador = @p0 OR cliente = @p0", "enderecos WHERE username = @p0", "termos_aceites WHERE username = @p0",
-                            "contas_terceiros WHERE username = @p0", "utilizadores WHERE username = @p0"}
-            Db.Executar("DELETE FROM " & tabela, Nome)
-        Next
-    End Sub
-End Class
+Imports Sitio
 
 ''' <summary>The consignment-note wizard (cliente/registo_envios.aspx) stepped through the site with its postbacks.</summary>
 Public Class RegistoEnviosTests
-    Implements IClassFixture(Of ContaRegistoEnvios)
+    Implements IDisposable
 
     Private Const Pagina As String = "cliente/registo_envios.aspx"
-    Private ReadOnly Conta As ContaRegistoEnvios
 
-    Public Sub New(conta As ContaRegistoEnvios)
-        Me.Conta = conta
+    ''' <summary>A copy of the demo account (profile, third-party accounts, contacts) with every term accepted, so that
+    ''' the wizard is reached without touching demo's pending term.</summary>
+    Private ReadOnly Conta As New ContaTeste("re_", copiaDemo:=True)
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Conta.Dispose()
     End Sub
-
-    Private Shared Function D(ParamArray pares() As String) As Dictionary(Of String, String)
-        Dim r As New Dictionary(Of String, String)
-        For i = 0 To pares.Length - 2 Step 2
-            r(pares(i)) = pares(i + 1)
-        Next
-        Return r
-    End Function
 
     Private Shared Sub Mudar(s As Sitio, campo As String, valor As String)
         s.Post(Nothing, D(campo, valor), s.Nome(campo))
@@ -92,7 +67,7 @@ Public Class RegistoEnviosTests
 
     <Fact>
     Public Sub Uma_carta_nova_passa_pelos_passos_grava_e_abre_as_etiquetas()
-        Dim s = Sitio.Entrar(Conta.Nome, "demo123"), nome = "Destino " & Guid.NewGuid().ToString("N")
+        Dim s = Conta.Entrar(), nome = "Destino " & Guid.NewGuid().ToString("N")
         s.Get(Pagina)
         ' the sender: from a contact code, from the id box that the pop-up and the autocomplete fill, from "my data"
         Mudar(s, "txtRemetenteCodigo", "C002")
@@ -127,7 +102,7 @@ Public Class RegistoEnviosTests
 
     <Fact>
     Public Sub Uma_carta_aberta_volta_com_os_seus_campos_e_grava_a_alteracao()
-        Dim s = Sitio.Entrar(Conta.Nome, "demo123"), nome = "Alterar " & Guid.NewGuid().ToString("N")
+        Dim s = Conta.Entrar(), nome = "Alterar " & Guid.NewGuid().ToString("N")
         Dim id = NovaCarta(s, nome)
         s.Get(Pagina & "?ID=" & id)
         s.Post("StartNextButton")
@@ -144,7 +119,7 @@ Public Class RegistoEnviosTests
 
     <Fact>
     Public Sub Duplicar_grava_uma_carta_nova_com_os_mesmos_dados()
-        Dim s = Sitio.Entrar(Conta.Nome, "demo123"), nome = "Duplicar " & Guid.NewGuid().ToString("N")
+        Dim s = Conta.Entrar(), nome = "Duplicar " & Guid.NewGuid().ToString("N")
         Dim id = NovaCarta(s, nome)
         s.Get(Pagina & "?IDD=" & id)
         AteAoFim(s)
@@ -157,7 +132,7 @@ Public Class RegistoEnviosTests
 
     <Fact>
     Public Sub Um_campo_do_destinatario_em_falta_ou_volumes_a_mais_param_o_passo_com_a_mensagem()
-        Dim s = Sitio.Entrar(Conta.Nome, "demo123")
+        Dim s = Conta.Entrar()
         s.Get(Pagina)
         s.Post("StartNextButton")
         Destinatario(s, "Sem morada", "")

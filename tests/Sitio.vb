@@ -23,6 +23,15 @@ Public Class Sitio
         Return s
     End Function
 
+    ''' <summary>A dictionary of the given key/value pairs, for posts.</summary>
+    Public Shared Function D(ParamArray pares() As String) As Dictionary(Of String, String)
+        Dim r As New Dictionary(Of String, String)
+        For i = 0 To pares.Length - 2 Step 2
+            r(pares(i)) = pares(i + 1)
+        Next
+        Return r
+    End Function
+
     Public Function [Get](caminho As String) As String
         Return Pedir(If(caminho.StartsWith("http"), caminho, Base & caminho), Nothing)
     End Function
@@ -110,4 +119,43 @@ Public Class Sitio
         Html = Encoding.UTF8.GetString(Bytes)
         Return Html
     End Function
+End Class
+
+''' <summary>A throwaway user of a test: a unique name with the prefix, a row in utilizadores with the given
+''' column/value pairs (or a copy of demo's row, password demo123, with its third-party accounts and contacts),
+''' every term accepted unless asked not to. Dispose deletes the user and its rows.</summary>
+Public Class ContaTeste
+    Implements IDisposable
+    Public ReadOnly Nome As String, Password As String
+
+    Public Sub New(prefixo As String, Optional colunas As Object() = Nothing, Optional copiaDemo As Boolean = False,
+                   Optional password As String = "demo123", Optional termos As Boolean = True)
+        Nome = prefixo & Guid.NewGuid().ToString("N").Substring(0, 10)
+        Me.Password = password
+        If copiaDemo Then
+            DAL.Db.Executar("INSERT INTO utilizadores SELECT (jsonb_populate_record(u, jsonb_build_object('username', @p0::text))).* FROM utilizadores u WHERE username = 'demo'", Nome)
+            DAL.Db.Executar("INSERT INTO contas_terceiros (username, conta) SELECT @p0, conta FROM contas_terceiros WHERE username = 'demo'", Nome)
+            DAL.Db.Executar("INSERT INTO enderecos SELECT (jsonb_populate_record(e, jsonb_build_object('username', @p0::text, 'id', gen_random_uuid()))).* FROM enderecos e WHERE username = 'demo'", Nome)
+        Else
+            Dim c = If(colunas, {}), v As New List(Of Object) From {Nome, DAL.Seguranca.Hash(password, "SHA")}, sql = "username, password"
+            For i = 0 To c.Length - 2 Step 2
+                sql &= ", " & CStr(c(i))
+                v.Add(c(i + 1))
+            Next
+            DAL.Db.Executar("INSERT INTO utilizadores (" & sql & ") VALUES (" & String.Join(", ", v.Select(Function(x, i) "@p" & i)) & ")", v.ToArray())
+        End If
+        If termos Then DAL.Db.Executar("INSERT INTO termos_aceites (username, versao) SELECT @p0, versao FROM termos_alertas", Nome)
+    End Sub
+
+    Public Function Entrar() As Sitio
+        Return Sitio.Entrar(Nome, Password)
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each t In {"cartas_porte WHERE utilizador = @p0 OR cliente = @p0", "recolhas WHERE cliente = @p0", "precos WHERE cliente = @p0",
+                       "enderecos WHERE username = @p0", "termos_aceites WHERE username = @p0", "contas_terceiros WHERE username = @p0",
+                       "utilizadores WHERE username = @p0"}
+            DAL.Db.Executar("DELETE FROM " & t, Nome)
+        Next
+    End Sub
 End Class
