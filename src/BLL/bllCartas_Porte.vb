@@ -36,8 +36,7 @@ Partial Public Class bllCartas_Porte
     Private Const SqlLista As String =
         "SELECT c.id::text AS ""ID"", c.validacao || '-' || c.serie || '-' || c.carta_porte AS ""CartaPorte"", " &
         "c.carta_porte AS ""Carta_Porte"", c.serie AS ""Serie"", c.validacao AS ""Validacao"", c.data AS ""Data"", " &
-        "c.data_fecho AS ""Data_Fecho"", c.para AS ""Para"", c.nomedestinatario AS ""NomeDestinatario"", " &
-        "CASE WHEN c.para <> '' THEN c.para ELSE c.nomedestinatario END AS ""Destinatario"", " &
+        "c.data_fecho AS ""Data_Fecho"", c.nomedestinatario AS ""Destinatario"", " &
         "c.cidadedestinatario AS ""CidadeDestinatario"", c.paisdestinatario AS ""PaisDestinatario"", " &
         "c.servico AS ""Servico"", c.referenciacliente AS ""ReferenciaCliente"", " &
         "COALESCE(NULLIF(p.n, 0), c.total_pacotes)::integer AS ""Pacotes"", " &
