@@ -127,6 +127,21 @@ Public Class EtiquetasTests
     End Sub
 
     <Fact>
+    Public Sub O_estado_guardado_so_sai_na_etiqueta_de_um_pais_US_ou_CA()
+        ' the texts of a note's label, both sides in the country, with or without the stored state
+        Dim textos = Function(pais As String, estado As String)
+                         Dim cp = Carta(1D)
+                         cp.PaisRemetente = pais : cp.PaisDestinatario = pais
+                         cp.USA_EstadoRemetente = estado : cp.USA_EstadoDestinatario = estado
+                         Using doc = Abrir(bllCartas_Porte.Etiquetas_PDF(cp, "Nacional 24h", FormatoEtiqueta.Mini, 1).PDF)
+                             Return Texto(doc.Pages(0))
+                         End Using
+                     End Function
+        Assert.Equal(textos("PT", ""), textos("PT", "CA"))
+        Assert.NotEqual(textos("US", ""), textos("US", "CA"))
+    End Sub
+
+    <Fact>
     Public Sub A_pagina_de_impressao_sem_etiqueta_na_sessao_responde_com_mensagem()
         Dim s = Sitio.Entrar()
         s.Get("Mapas/printetiqueta.aspx?ID=" & Guid.NewGuid().ToString())

@@ -79,6 +79,9 @@ Public Class RegistoEnviosTests
         Assert.Contains("value=""Rua das Flores, 10""", s.Html)
         s.Post("StartNextButton")
         Destinatario(s, nome, "Rua do Teste, 1")
+        ' Observações typed before the step's postbacks comes back as typed
+        Dim obs = "Frágil" & vbCrLf & "Não empilhar"
+        s.Post(Nothing, D("txtObservacoes", obs, "cboServicos", "N24"), s.Nome("cboServicos"))
         Servico(s, 2)
         Pacotes(s)
         Assert.Contains("2 Vol.", s.Html)
@@ -92,6 +95,7 @@ Public Class RegistoEnviosTests
         Assert.True(CInt(t.Rows(0)(1)) > 0)
         Assert.Equal(1L, t.Rows(0)(2))
         Assert.Equal(2L, t.Rows(0)(3))
+        Assert.Equal(obs, Db.Valor("SELECT pedido_documento_observacoes FROM cartas_porte WHERE nomedestinatario = @p0", nome))
         ' back on the page, which opens the labels' PDF
         Dim etiqueta = Regex.Match(s.Html, "window\.open\('\.\./(Mapas/printetiqueta\.aspx\?ID=[0-9a-f-]+)'")
         Assert.True(etiqueta.Success, "the page does not open the labels")

@@ -197,11 +197,16 @@ Partial Public Class bllCartas_Porte
         End Function
 
         Private Shared Function LocalidadeDestino(cp As clsCartas_Porte) As String
-            Return JuntarNaoVazios(" ", cp.CodigoPostalDestinatario, JuntarNaoVazios(", ", cp.CidadeDestinatario, cp.USA_EstadoDestinatario))
+            Return JuntarNaoVazios(" ", cp.CodigoPostalDestinatario, JuntarNaoVazios(", ", cp.CidadeDestinatario, EstadoDoPais(cp.PaisDestinatario, cp.USA_EstadoDestinatario)))
         End Function
 
         Private Shared Function LocalidadeRemetente(cp As clsCartas_Porte) As String
-            Return JuntarNaoVazios(" ", cp.CodigoPostalRemetente, JuntarNaoVazios(", ", cp.CidadeRemetente, cp.USA_EstadoRemetente))
+            Return JuntarNaoVazios(" ", cp.CodigoPostalRemetente, JuntarNaoVazios(", ", cp.CidadeRemetente, EstadoDoPais(cp.PaisRemetente, cp.USA_EstadoRemetente)))
+        End Function
+
+        ''' <summary>The state only where the note's country has one (US, CA), as the wizard's summary shows it.</summary>
+        Private Shared Function EstadoDoPais(pais As String, uf As String) As String
+            Return If(pais = "US" OrElse pais = "CA", uf, "")
         End Function
 
         Private Shared Function Extras(cp As clsCartas_Porte) As String
