@@ -42,7 +42,7 @@ Partial Public Class CP_Estado_Pop
                 Label2.Text = "Carta de Porte não foi encontrada."
             End If
         Catch ex As Exception
-            Label2.Text = "Erro ao carregar dados!" & vbNewLine & ex.Message
+            Label2.Text = "Erro ao carregar dados!" & vbNewLine & Server.HtmlEncode(ex.Message)
         End Try
     End Sub
 

@@ -172,7 +172,7 @@ Partial Class PedidoCotacao
 
             ' An empty or unparsable count, or one above 32767 that does not fit Int16, parses to
             ' 0 and is rejected here.
-            If (Mercadoria.Volumes = 0) Then
+            If (Mercadoria.Volumes <= 0) Then
                 Throw New Exception("Nº de volumes inválio no mercado")
             End If
 

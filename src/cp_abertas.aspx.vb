@@ -14,7 +14,7 @@ Partial Class cliente_cp_abertas
     Private Sub Carregar_Dados()
         dgListagem.DataSource = bllCartas_Porte.Abertas(CType(Session("User"), clsUtilizadores).Username)
         dgListagem.DataBind()
-        If dgListagem.Rows.Count = 0 Then Panel2.Visible = False
+        Panel2.Visible = dgListagem.Rows.Count > 0
     End Sub
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -80,7 +80,7 @@ Partial Class cliente_cp_abertas
 
     Protected Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         bllCartas_Porte.Fechar_Dia(CType(Session("User"), clsUtilizadores).Username, CType(Session("User"), clsUtilizadores).Username)
-        Imprimir_Fecho(CType(Session("User"), Classes.clsUtilizadores).Username, Date.UtcNow)
+        Imprimir_Fecho(CType(Session("User"), Classes.clsUtilizadores).Username, Now)
         Carregar_Dados()
     End Sub
 

@@ -39,7 +39,7 @@ Partial Class cliente_escolha_contacto
 		For Each linha As WebControls.GridViewRow In dgListagem.Rows
 			bt = linha.Cells(3).Controls(1)
 			bt.ID = "Selectionar_" & linha.RowIndex
-			bt.OnClientClick = "javascript:window.opener.SetControlValue('" & System.Web.HttpUtility.JavaScriptStringEncode(_controlToEdit) & "','" & dgListagem.DataKeys.Item(linha.RowIndex).Value.ToString & "','" & IsPostBack & "');"
+			bt.OnClientClick = "javascript:window.opener.SetControlValue('" & System.Web.HttpUtility.JavaScriptStringEncode(_controlToEdit) & "','" & dgListagem.DataKeys.Item(linha.RowIndex).Value.ToString & "','" & _isPostBack & "');"
 		Next
 	End Sub
 End Class

@@ -24,27 +24,27 @@ Partial Class cliente_historico
     ''' </summary>
     Public Function Ver_Se_Visivel_Prova_Entrega(Prova_Entrega As String) As Boolean
         ' The match ignores case, so "HTTP" and "https" links also enable the click.
-        Return IIf(String.IsNullOrEmpty(Prova_Entrega), False, Prova_Entrega.ToLower.StartsWith("http"))
+        Return If(String.IsNullOrEmpty(Prova_Entrega), False, Prova_Entrega.ToLower.StartsWith("http"))
     End Function
     ''' <summary>
     ''' Verificação se deverá permitir o click a 
     ''' </summary>
     Public Function Ver_Se_Visivel_DAC(DAC As String) As Boolean
-        Return IIf(String.IsNullOrEmpty(DAC), False, DAC.ToLower.StartsWith("http"))
+        Return If(String.IsNullOrEmpty(DAC), False, DAC.ToLower.StartsWith("http"))
     End Function
     ''' <summary>
     ''' Click da Prova de Entrega
     ''' </summary>
     ''' <param name="Prova_Entrega">URL da Prova de Entrega</param>
     Public Function Prova_Entrega_Click(Prova_Entrega As String) As String
-        Return IIf(Prova_Entrega.ToLower.StartsWith("http"), "javascript:popup('" & Prova_Entrega & "');", "")
+        Return IIf(Prova_Entrega.ToLower.StartsWith("http"), "javascript:popup('" & HttpUtility.JavaScriptStringEncode(Prova_Entrega) & "');", "")
     End Function
     ''' <summary>
     ''' Click do DAC
     ''' </summary>
     ''' <param name="DAC">URL do DAC</param>
     Public Function DAC_Click(DAC As String) As String
-        Return IIf(DAC.ToLower.StartsWith("http"), "javascript:popup('" & DAC & "');", "")
+        Return IIf(DAC.ToLower.StartsWith("http"), "javascript:popup('" & HttpUtility.JavaScriptStringEncode(DAC) & "');", "")
     End Function
     ''' <summary>
     ''' Devolve uma Data formatada

@@ -70,8 +70,7 @@ Public Class importaragenda
 
         'Classe auxiliar para guardar os erros
         Dim lista_Errados As New List(Of erroImportacao)
-        ' Counts only insert failures. Lines with the wrong field count go to the grid without
-        ' being counted here.
+        ' Counts the lines with the wrong field count and the insert failures, as the grid lists them.
         Dim contaErros As Integer
         Dim contaSucesso As Integer
 
@@ -94,6 +93,7 @@ Public Class importaragenda
                 If dados.Length <> 11 Then
                     'Erro, os dados não estão bem preparados
                     lista_Errados.Add(New erroImportacao With {.Erro = "Linha inválida", .Linha = linha})
+                    contaErros += 1
                 Else
 
                     'Inserir o endereço

@@ -61,6 +61,7 @@ Partial Class Recolhas
     End Sub
 
     Protected Sub btnGravar_Click(sender As Object, e As EventArgs) Handles btnGravar.Click
+        If Not Page.IsValid Then Exit Sub
         Try
             Dim oRecolha As New Classes.Recolha
             oRecolha.Cliente = System.Web.HttpContext.Current.User.Identity.Name
@@ -184,7 +185,7 @@ Partial Class Recolhas
             ' Unparsable text leaves the count at 0, which is rejected. Weight and sizes are read
             ' only for a positive count.
             Integer.TryParse(Temp, oMercadora.Volumes)
-            If oMercadora.Volumes = 0 Then
+            If oMercadora.Volumes <= 0 Then
                 Throw New Exception(String.Format("Nº de volumes inválio no mercado {0}", Mercadoria))
             End If
             If oMercadora.Volumes > 0 Then

@@ -62,7 +62,7 @@ Partial Class cliente_registo
             Catch ex As Exception
 
                 Response.Write("<script language=javascript>" &
-                    "alert(""Erro criar o registo!\n" & ex.Message & """)" &
+                    "alert(""Erro criar o registo!\n" & HttpUtility.JavaScriptStringEncode(ex.Message) & """)" &
                     "</script>")
 
             End Try

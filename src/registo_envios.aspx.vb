@@ -27,7 +27,8 @@ Partial Class cliente_registo_envios
     End Sub
 
     Protected Overrides Sub OnError(ByVal e As EventArgs)
-        clsFuncoes_Auxiliares.UserMsgBox(Me, "Ocorreu um erro durante a criação da carta de porte." & vbCrLf & e.ToString())
+        clsFuncoes_Auxiliares.UserMsgBox(Me, "Ocorreu um erro durante a criação da carta de porte." & vbCrLf & Server.GetLastError().Message)
+        MyBase.OnError(e)
     End Sub
 
     Protected Sub Page_Error(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Error
@@ -208,9 +209,9 @@ Partial Class cliente_registo_envios
             txtRecolha_Pacotes.Text = umaCarta_Porte.Recolha_Pacotes
             cbEntrega_Sabado.Checked = umaCarta_Porte.EntregaSabado
 
-            cboPagamentoPortes.SelectedValue = CType(Session("User"), clsUtilizadores).PagamentoPortes
+            cboPagamentoPortes.SelectedValue = umaCarta_Porte.PagamentoPortes
             cboContaPagamentoPortes.Text = umaCarta_Porte.ContaTerceiros
-            cboPagamentoDespesasAlfandegarias.SelectedValue = CType(Session("User"), clsUtilizadores).PagamentoDespesasAlfandegarias
+            cboPagamentoDespesasAlfandegarias.SelectedValue = umaCarta_Porte.PagamentoDespesasAlfandegarias
             cboPagamentoDespesasAlfandegariasConta.Text = umaCarta_Porte.PagamentoDespesasAlfandegariasConta
 
 
@@ -231,6 +232,8 @@ Partial Class cliente_registo_envios
 
             cboAgendarRecolhaDataInicial.SelectedValue = If(umaCarta_Porte.Data_Recolha Is Nothing, "09:00", umaCarta_Porte.Data_Recolha.Value.ToString("HH:mm"))
             cboAgendarRecolhaDataFinal.SelectedValue = If(umaCarta_Porte.DataRecolhaFinal Is Nothing, "18:00", umaCarta_Porte.DataRecolhaFinal.Value.ToString("HH:mm"))
+            cboAgendarRecolhaDataInicial2.SelectedValue = If(umaCarta_Porte.DataRecolhaInicial2 Is Nothing, "00:00", umaCarta_Porte.DataRecolhaInicial2.Value.ToString("HH:mm"))
+            cboAgendarRecolhaDataFinal2.SelectedValue = If(umaCarta_Porte.DataRecolhaFinal2 Is Nothing, "00:00", umaCarta_Porte.DataRecolhaFinal2.Value.ToString("HH:mm"))
 
             cbAgendarRecolha_CheckedChanged(Nothing, Nothing)
 
@@ -1033,7 +1036,7 @@ Partial Class cliente_registo_envios
         End If
     End Sub
 
-    Protected Sub Wizard1_NextButtonClick(ByVal sender As Object, ByVal e As WizardNavigationEventArgs) Handles Wizard1.PreviousButtonClick, Wizard1.NextButtonClick
+    Protected Sub Wizard1_NextButtonClick(ByVal sender As Object, ByVal e As WizardNavigationEventArgs) Handles Wizard1.NextButtonClick
         Select Case e.CurrentStepIndex
             Case 0
                 If Not Validar_Origem() Then

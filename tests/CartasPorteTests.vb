@@ -158,13 +158,15 @@ Public Class CartasPorteTests
         Using c As New Cliente
             Dim a = c.Nova(), b = c.Nova(), velha = c.Nova()
             bllCartas_Porte.AnularCPCliente(Nothing, Codigo(b), c.Nome)
-            Db.Executar("UPDATE cartas_porte SET prova_entrega = 'https://pod.example.com/1' WHERE id = @p0::uuid", a.ID)
+            Db.Executar("UPDATE cartas_porte SET prova_entrega = 'https://pod.example.com/1', dac = 'https://pod.example.com/dac?nome=O''Neil' WHERE id = @p0::uuid", a.ID)
             Db.Executar("UPDATE cartas_porte SET data = now() - interval '10 days' WHERE id = @p0::uuid", velha.ID)
             Dim s = c.Entrar()
             s.Get("cliente/historico.aspx")
             Assert.Contains(Codigo(b), s.Html)
             Assert.DoesNotContain(Codigo(velha), s.Html)
             Assert.Contains("javascript:popup(&#39;https://pod.example.com/1&#39;)", s.Html)
+            ' a quote in a stored link stays inside the script's string
+            Assert.Contains("javascript:popup(&#39;https://pod.example.com/dac?nome=O\u0027Neil&#39;)", s.Html)
             Assert.NotNull(Comando(s.Html, a, "lbAnular"))
             Assert.Null(Comando(s.Html, b, "lbAnular"))
             s.Post("btnCarregar", New Dictionary(Of String, String) From {{"txtData_Inicio", Date.Now.AddDays(-11).ToString("dd-MM-yyyy")}})
@@ -185,6 +187,10 @@ Public Class CartasPorteTests
             Assert.Contains("Carta de Porte inválida", s.Html)
             s.Get("cliente/CP_Estado_Pop.aspx?CP=10-1900-1")
             Assert.Contains("Carta de Porte não foi encontrada.", s.Html)
+            ' a mistyped code: the error shows the typed text as text
+            s.Get("cliente/CP_Estado_Pop.aspx?CP=1%262-2026-1")
+            Assert.Contains("Erro ao carregar dados!", s.Html)
+            Assert.DoesNotContain("""1&2""", s.Html)
         End Using
     End Sub
 

@@ -92,6 +92,8 @@ Public Class CotacoesTests
             s.Get("cliente/pedidocotacao.aspx")
             s.Post("btnCalcular")
             Assert.Contains("Tem de descrever a mercadoria a enviar.", s.Html)
+            s.Post("btnAdicionar", New Dictionary(Of String, String) From {{"txtNVolumes", "-2"}, {"txtPeso$txt", "1,5"}})
+            Assert.Contains("Nº de volumes inválio no mercado", s.Html)
             s.Post("btnAdicionar", New Dictionary(Of String, String) From {{"txtNVolumes", "2"}, {"txtPeso$txt", "1,5"}})
             s.Post("btnCalcular", New Dictionary(Of String, String) From {{"cbDAC", "on"}})
             Assert.Contains("opencotacao.aspx?Servico=N24", s.Html)

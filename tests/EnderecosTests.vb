@@ -83,7 +83,7 @@ Public Class EnderecosTests
         Dim s = Conta.Entrar()
         s.Get("cliente/escolha_contacto.aspx?controlID=txtIDDestino&isPostBack=true")
         Assert.Contains("Escolhido", s.Html)
-        Assert.Contains("window.opener.SetControlValue('txtIDDestino','" & c.ID_Endereco & "'", WebUtility.HtmlDecode(s.Html))
+        Assert.Contains("window.opener.SetControlValue('txtIDDestino','" & c.ID_Endereco & "','true');", WebUtility.HtmlDecode(s.Html))
     End Sub
 
     <Theory>

@@ -67,10 +67,12 @@ Public Class RecolhasTests
     End Sub
 
     <Fact>
-    Public Sub Linhas_do_mesmo_tipo_juntam_se_e_uma_linha_removida_nao_se_grava()
+    Public Sub Linhas_do_mesmo_tipo_juntam_se_e_uma_linha_removida_ou_negativa_nao_se_grava()
         Dim s = Abrir()
         Adicionar(s, "1", "caixa", "2", "3")
         Adicionar(s, "1", "caixa", "1", "1,5")
+        Adicionar(s, "1", "caixa", "-2", "1")
+        Assert.Contains("Nº de volumes inválio no mercado", s.Html)
         Adicionar(s, "3", "caixa", "1", "1")
         s.Post(Nothing, New Dictionary(Of String, String) From {{"__EVENTARGUMENT", "Delete$1"}},
                eventTarget:="ctl00$MainContent$dgListagem")
@@ -114,10 +116,15 @@ Public Class RecolhasTests
     End Sub
 
     <Fact>
-    Public Sub Hoje_depois_da_hora_limite_e_recusado()
-        ' Only on a working day: a weekend or holiday today is refused first for that reason.
-        If Not Util(Date.Today) OrElse Feriado(Date.Today) Then Return
-        Recusa(Date.Today, "Já não é possivel marcar recolhas para hoje!")
+    Public Sub Hoje_depois_da_hora_limite_ou_um_dia_passado_e_recusado()
+        ' The date's validator holds on the server too (a post without the browser's script): after the cut-off
+        ' hour the first day is tomorrow. The past day is a working one, which nothing else would refuse.
+        Recusa(Date.Today, "Só pode marcar recolhas a partir de amanhã")
+        Dim d = Date.Today.AddDays(-1)
+        While Not Util(d) OrElse Feriado(d)
+            d = d.AddDays(-1)
+        End While
+        Recusa(d, "Só pode marcar recolhas a partir de amanhã")
     End Sub
 
     <Fact>

@@ -108,6 +108,10 @@ Public Class RegistoEnviosTests
     Public Sub Uma_carta_aberta_volta_com_os_seus_campos_e_grava_a_alteracao()
         Dim s = Conta.Entrar(), nome = "Alterar " & Guid.NewGuid().ToString("N")
         Dim id = NovaCarta(s, nome)
+        ' the note's own payment choices, not the user's defaults (1), and its pickup with a second window
+        Db.Executar("UPDATE cartas_porte SET pagamentoportes = 2, pagamentodespesasalfandegarias = 2, cartaporterecolha = true, " &
+                    "data_recolha = @p1, datarecolhafinal = @p1 + interval '9 hours', datarecolhainicial2 = @p1 + interval '5 hours', " &
+                    "datarecolhafinal2 = @p1 + interval '7 hours' WHERE id = @p0::uuid", id, Date.Today.AddDays(1).AddHours(9))
         s.Get(Pagina & "?ID=" & id)
         s.Post("StartNextButton")
         Assert.Contains("value=""" & nome & """", s.Html)
@@ -116,9 +120,10 @@ Public Class RegistoEnviosTests
         s.Post("StepNextButton", D("txtReferenciaCliente", "ALTERADA"))
         s.Post("StepNextButton")
         s.Post("FinishButton")
-        Dim t = Db.Tabela("SELECT id::text, referenciacliente, total_pacotes FROM cartas_porte WHERE nomedestinatario = @p0", nome)
+        Dim t = Db.Tabela("SELECT id::text, referenciacliente, total_pacotes, pagamentoportes, pagamentodespesasalfandegarias, " &
+                          "to_char(datarecolhainicial2, 'HH24:MI'), to_char(datarecolhafinal2, 'HH24:MI') FROM cartas_porte WHERE nomedestinatario = @p0", nome)
         Assert.Equal(1, t.Rows.Count)
-        Assert.Equal({id, "ALTERADA", "2"}, {CStr(t.Rows(0)(0)), CStr(t.Rows(0)(1)), CStr(t.Rows(0)(2))})
+        Assert.Equal({id, "ALTERADA", "2", "2", "2", "14:00", "16:00"}, t.Rows(0).ItemArray.Select(Function(v) CStr(v)))
     End Sub
 
     <Fact>
@@ -142,6 +147,11 @@ Public Class RegistoEnviosTests
         Destinatario(s, "Sem morada", "")
         Assert.Contains("Tem de preencher a morada no destino.", s.Html)
         Assert.Contains("$txtDestinatarioMorada1""", s.Html)
+        ' Back leaves the incomplete step without checking it
+        s.Post("StepPreviousButton")
+        Assert.DoesNotContain("Tem de preencher a morada no destino.", s.Html)
+        Assert.Contains("$txtRemetenteNome""", s.Html)
+        s.Post("StartNextButton")
         Destinatario(s, "Sem morada", "Rua do Teste, 1")
         Dim maximo = bllServicos.Ficha("N24").N_Volumes_MAX
         Servico(s, maximo + 1)
