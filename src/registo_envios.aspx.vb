@@ -336,13 +336,13 @@ Partial Class cliente_registo_envios
     Protected Sub cboTipo_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
 
         CarregarCartaPorteAvisosExtras(bllCartas_Porte.getCartasPorteAvisosExtras(CType(Session("User"), clsUtilizadores).Username, Me.cboServicos.SelectedValue, Me.txtRemetenteCP.Text, Me.txtRemetenteCidade.Text, Me.txtRemetentePais.SelectedValue, Me.txtDestinatarioCP.Text, Me.txtDestinatarioCidade.Text, Me.txtDestinatarioPais.SelectedValue, Me.cboTipo.SelectedValue))
-        Dim paketeCoumNicar As New List(Of String)(New String() {
+        Dim pacotesUnicos As New List(Of String)(New String() {
             "ENV",
             "LTR"
          })
 
 
-        If paketeCoumNicar.Contains(cboTipo.SelectedValue.ToString.ToUpper) Then
+        If pacotesUnicos.Contains(cboTipo.SelectedValue.ToString.ToUpper) Then
             txtN_Pacotes.Text = 1
             chbIguais.Checked = False
             txtN_Pacotes.Enabled = False
@@ -359,11 +359,11 @@ Partial Class cliente_registo_envios
         CarregarCartaPorteAvisosExtras2(bllCartas_Porte.getCartasPorteAvisosExtras(CType(Session("User"), clsUtilizadores).Username, Me.cboServicos.SelectedValue, Me.txtRemetenteCP.Text, Me.txtRemetenteCidade.Text, Me.txtRemetentePais.SelectedValue, Me.txtDestinatarioCP.Text, Me.txtDestinatarioCidade.Text, Me.txtDestinatarioPais.SelectedValue, Me.cboTipo.SelectedValue))
 
 
-        Dim paketeCoumNicar As New List(Of String)(New String() {
+        Dim pacotesUnicos As New List(Of String)(New String() {
             "ENV",
             "LTR"
          })
-        If paketeCoumNicar.Contains(cboTipo.SelectedValue.ToString.ToUpper) Then
+        If pacotesUnicos.Contains(cboTipo.SelectedValue.ToString.ToUpper) Then
             txtN_Pacotes.Text = 1
             chbIguais.Checked = False
             txtN_Pacotes.Enabled = False
@@ -411,8 +411,7 @@ Partial Class cliente_registo_envios
     End Sub
 
     Public Function Mostra_Medidas(ByVal Altura As String, ByVal Largura As String, ByVal Comprimento As String) As String
-        Dim tempString As String = Altura & " * " & Largura & " * " & Comprimento
-        Return tempString
+        Return Altura & " * " & Largura & " * " & Comprimento
     End Function
 
     Private Function Remove_Ponto(ByVal Medida As String) As String
@@ -558,22 +557,22 @@ Partial Class cliente_registo_envios
             umaCarta_Porte.DataRecolhaFinal2 = Nothing
 
             Dim Data As DateTime = Convert.ToDateTime(txtAgendarRecolhaDia.Text)
-            Dim _DadosFinal As String() = cboAgendarRecolhaDataInicial.SelectedValue.ToString.Split(":")
-            Dim HH = Val(_DadosFinal(0))
-            Dim MM = Val(_DadosFinal(1))
+            Dim _Dados As String() = cboAgendarRecolhaDataInicial.SelectedValue.ToString.Split(":")
+            Dim HH = Val(_Dados(0))
+            Dim MM = Val(_Dados(1))
             umaCarta_Porte.Data_Recolha = New Date(Data.Year, Data.Month, Data.Day, HH, MM, 0)
-            _DadosFinal = cboAgendarRecolhaDataFinal.SelectedValue.ToString.Split(":")
-            HH = Val(_DadosFinal(0))
-            MM = Val(_DadosFinal(1))
+            _Dados = cboAgendarRecolhaDataFinal.SelectedValue.ToString.Split(":")
+            HH = Val(_Dados(0))
+            MM = Val(_Dados(1))
             umaCarta_Porte.DataRecolhaFinal = New Date(Data.Year, Data.Month, Data.Day, HH, MM, 0)
             If (cboAgendarRecolhaDataInicial2.SelectedValue.ToString <> "00:00") And (cboAgendarRecolhaDataFinal2.SelectedValue.ToString <> "00:00") Then
-                _DadosFinal = cboAgendarRecolhaDataInicial2.SelectedValue.ToString.Split(":")
-                HH = Val(_DadosFinal(0))
-                MM = Val(_DadosFinal(1))
+                _Dados = cboAgendarRecolhaDataInicial2.SelectedValue.ToString.Split(":")
+                HH = Val(_Dados(0))
+                MM = Val(_Dados(1))
                 umaCarta_Porte.DataRecolhaInicial2 = New Date(Data.Year, Data.Month, Data.Day, HH, MM, 0)
-                _DadosFinal = cboAgendarRecolhaDataFinal2.SelectedValue.ToString.Split(":")
-                HH = Val(_DadosFinal(0))
-                MM = Val(_DadosFinal(1))
+                _Dados = cboAgendarRecolhaDataFinal2.SelectedValue.ToString.Split(":")
+                HH = Val(_Dados(0))
+                MM = Val(_Dados(1))
                 umaCarta_Porte.DataRecolhaFinal2 = New Date(Data.Year, Data.Month, Data.Day, HH, MM, 0)
             End If
 
@@ -808,10 +807,10 @@ Partial Class cliente_registo_envios
 
                         aux_label = itm.Cells(0).FindControl("lblN_Pacote")
 
-                        Dim total_Packages As String = "0"
+                        Dim N_Pacote As String = "0"
 
                         If aux_label IsNot Nothing Then
-                            total_Packages = aux_label.Text
+                            N_Pacote = aux_label.Text
                         End If
 
                         aux_Textbox = itm.Cells(0).FindControl("txtAltura")
@@ -1078,10 +1077,10 @@ Partial Class cliente_registo_envios
             Session("Posicao") = Nothing
             Dim offset = 0
             For Each _Etiqueta In bllCartas_Porte.Carta_Porte_Etiqueta(Carta_Porte, Serie, formatEtiqueta, posicao)
-                Dim RV As String = Guid.NewGuid.ToString
-                Session(RV) = _Etiqueta
+                Dim sessionName As String = Guid.NewGuid.ToString
+                Session(sessionName) = _Etiqueta
 
-                Response.Write("<script type=""text/javascript"" language=""javascript"">window.open('../Mapas/printetiqueta.aspx?ID=" & RV & "','" & _Etiqueta.Nome & "','toolbar=0,location=0,directories=0,width=520,height=350,left=" & offset & ",top=0,scrollbars=0,status=0'); </script>")
+                Response.Write("<script type=""text/javascript"" language=""javascript"">window.open('../Mapas/printetiqueta.aspx?ID=" & sessionName & "','" & _Etiqueta.Nome & "','toolbar=0,location=0,directories=0,width=520,height=350,left=" & offset & ",top=0,scrollbars=0,status=0'); </script>")
                 offset += 50
             Next
 
@@ -1270,12 +1269,11 @@ Partial Class cliente_registo_envios
                     txtN_Pacotes.Enabled = True
                 End If
 
-                Dim Packekts As List(Of ServicoPacotesPesos) = umServico.Pacotes
+                Dim Pacotes As List(Of ServicoPacotesPesos) = umServico.Pacotes
 
 
-                Dim ___Pode_Recolher As Boolean = umServico.Recolha_Entrega
-                cbRecolha_Entrega.Visible = ___Pode_Recolher
-                Pode_Recolher = ___Pode_Recolher
+                Pode_Recolher = umServico.Recolha_Entrega
+                cbRecolha_Entrega.Visible = Pode_Recolher
                 If Not Pode_Recolher Then
                     pnlRecolha.Visible = False
                 End If
@@ -1321,8 +1319,8 @@ Partial Class cliente_registo_envios
 
 
 
-                If (Packekts IsNot Nothing) AndAlso (umServico.TipoVolumesExtras IsNot Nothing) Then
-                    Packekts.AddRange(umServico.TipoVolumesExtras.Select(Function(x)
+                If (Pacotes IsNot Nothing) AndAlso (umServico.TipoVolumesExtras IsNot Nothing) Then
+                    Pacotes.AddRange(umServico.TipoVolumesExtras.Select(Function(x)
                                                                              Return New ServicoPacotesPesos With
                                                                              {
                                                                                  .Pacote = x.TipoVolume,
@@ -1330,13 +1328,13 @@ Partial Class cliente_registo_envios
                                                                              }
                                                                          End Function).ToList)
                 End If
-                If (Packekts IsNot Nothing) AndAlso (Packekts.Count > 0) Then
-                    cboTipo.DataSource = Packekts
+                If (Pacotes IsNot Nothing) AndAlso (Pacotes.Count > 0) Then
+                    cboTipo.DataSource = Pacotes
                     cboTipo.DataTextField = "PacoteNome"
                     cboTipo.DataValueField = "Pacote"
                     cboTipo.DataBind()
                     If Not String.IsNullOrEmpty(aux_TipoSel) Then
-                        If (Packekts Is Nothing) OrElse (Packekts.Where(Function(x) x.Pacote.ToLower = aux_TipoSel.ToLower).FirstOrDefault Is Nothing) Then
+                        If (Pacotes Is Nothing) OrElse (Pacotes.Where(Function(x) x.Pacote.ToLower = aux_TipoSel.ToLower).FirstOrDefault Is Nothing) Then
                             cboTipo.SelectedIndex = -1
                         Else
                             cboTipo.SelectedValue = aux_TipoSel
