@@ -167,8 +167,7 @@ Partial Class PedidoCotacao
 
             Dim Mercadoria As New PedidoCotacaoVolume
 
-            Dim nvolumes As String = txtNVolumes.Text
-            Int16.TryParse(nvolumes, Mercadoria.Volumes)
+            Int16.TryParse(txtNVolumes.Text, Mercadoria.Volumes)
 
             ' An empty or unparsable count, or one above 32767 that does not fit Int16, parses to
             ' 0 and is rejected here.
@@ -185,16 +184,9 @@ Partial Class PedidoCotacao
                     Throw New Exception("Peso inválio no mercado")
                 End If
 
-                Dim comprimento = txtComprimento.Text
-                Decimal.TryParse(comprimento, Mercadoria.Comprimento)
-                Dim largura = txtLargura.Text
-                Decimal.TryParse(largura, Mercadoria.Largura)
-                Dim altura = txtAltura.Text
-                Decimal.TryParse(altura, Mercadoria.Altura)
-
-                Mercadoria.Comprimento = Mercadoria.Comprimento
-                Mercadoria.Largura = Mercadoria.Largura
-                Mercadoria.Altura = Mercadoria.Altura
+                Decimal.TryParse(txtComprimento.Text, Mercadoria.Comprimento)
+                Decimal.TryParse(txtLargura.Text, Mercadoria.Largura)
+                Decimal.TryParse(txtAltura.Text, Mercadoria.Altura)
 
             End If
 

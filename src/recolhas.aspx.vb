@@ -19,11 +19,11 @@ Partial Class Recolhas
             Me.rvDataRecolha.MaximumValue = Date.MaxValue.ToString("yyyy-MM-dd")
             ' Only the hour and minute of the user's HoraLimiteRecolha are used. They are applied
             ' to today's date.
-            Dim HoraLimiteEntrega As Date = DirectCast(Session("User"), clsUtilizadores).HoraLimiteRecolha
+            Dim HoraLimiteRecolha As Date = DirectCast(Session("User"), clsUtilizadores).HoraLimiteRecolha
             '
             ' Caso já tenha passado a hora limite, só pode marcar a partir de amanhã
             '
-            If Now > New Date(Now.Year, Now.Month, Now.Day, HoraLimiteEntrega.Hour, HoraLimiteEntrega.Minute, 0) Then
+            If Now > New Date(Now.Year, Now.Month, Now.Day, HoraLimiteRecolha.Hour, HoraLimiteRecolha.Minute, 0) Then
                 ' After the user's cut-off time, n = 1 moves both the validator minimum and the
                 ' default date to tomorrow. For example, with a cut-off of 16:30 and a current
                 ' time of 17:00, the earliest date is tomorrow.
@@ -105,12 +105,12 @@ Partial Class Recolhas
             '
             ' já não é possivel marcar recolha para o proprio dia após a hora limite
             '
-            Dim HoraLimiteEntrega As Date = DirectCast(Session("User"), clsUtilizadores).HoraLimiteRecolha
+            Dim HoraLimiteRecolha As Date = DirectCast(Session("User"), clsUtilizadores).HoraLimiteRecolha
             If oRecolha.DataRecolhaPedida.Date = Now.Date Then
                 ' The date field's minimum is set only on the first load, so a page left open past
                 ' the cut-off hour could still post today's date. This server-side check catches
                 ' that case.
-                If Now > New Date(Now.Year, Now.Month, Now.Day, HoraLimiteEntrega.Hour, HoraLimiteEntrega.Minute, 0) Then
+                If Now > New Date(Now.Year, Now.Month, Now.Day, HoraLimiteRecolha.Hour, HoraLimiteRecolha.Minute, 0) Then
                     Throw New Exception("Já não é possivel marcar recolhas para hoje!")
                 End If
             End If
@@ -180,26 +180,20 @@ Partial Class Recolhas
             oMercadora.Tipo_Pacote = Me.cboTipo.SelectedValue
             oMercadora.TipoPacoteDescricao = Me.cboTipo.SelectedItem.ToString
             oMercadora.Descricao = Mercadoria
-            Dim Temp As String = ""
-            Temp = Me.txtNVolumes.Text
             ' Unparsable text leaves the count at 0, which is rejected. Weight and sizes are read
             ' only for a positive count.
-            Integer.TryParse(Temp, oMercadora.Volumes)
+            Integer.TryParse(Me.txtNVolumes.Text, oMercadora.Volumes)
             If oMercadora.Volumes <= 0 Then
                 Throw New Exception(String.Format("Nº de volumes inválio no mercado {0}", Mercadoria))
             End If
             If oMercadora.Volumes > 0 Then
-                Temp = Me.txtPeso.Text
-                Decimal.TryParse(Temp, oMercadora.Peso)
+                Decimal.TryParse(Me.txtPeso.Text, oMercadora.Peso)
                 If oMercadora.Peso = 0 Then
                     Throw New Exception(String.Format("Peso inválio no mercado {0}", Mercadoria))
                 End If
-                Temp = Me.txtComprimento.Text
-                Decimal.TryParse(Temp, oMercadora.Comprimento)
-                Temp = Me.txtLargura.Text
-                Decimal.TryParse(Temp, oMercadora.Largura)
-                Temp = Me.txtAltura.Text
-                Decimal.TryParse(Temp, oMercadora.Altura)
+                Decimal.TryParse(Me.txtComprimento.Text, oMercadora.Comprimento)
+                Decimal.TryParse(Me.txtLargura.Text, oMercadora.Largura)
+                Decimal.TryParse(Me.txtAltura.Text, oMercadora.Altura)
                 ' Each dimension is divided by 100, so 120 becomes 1.2.
                 oMercadora.Comprimento = oMercadora.Comprimento / 100
                 oMercadora.Largura = oMercadora.Largura / 100
@@ -224,11 +218,11 @@ Partial Class Recolhas
             dgListagem.DataBind()
 
             ' The inputs are reset to 1 ready for the next line.
-            Me.txtNVolumes.Text = CStr(1)
-            Me.txtComprimento.Text = CStr(1)
-            Me.txtLargura.Text = CStr(1)
-            Me.txtAltura.Text = CStr(1)
-            Me.txtPeso.Text = CStr(1)
+            Me.txtNVolumes.Text = "1"
+            Me.txtComprimento.Text = "1"
+            Me.txtLargura.Text = "1"
+            Me.txtAltura.Text = "1"
+            Me.txtPeso.Text = "1"
 
         Catch ex As Exception
             clsFuncoes_Auxiliares.UserMsgBox(Me, String.Format("Erro ao gravar os dados!{0}{1}", Environment.NewLine, ex.Message))
