@@ -7,8 +7,8 @@ Partial Class cliente_alterar_pass
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Not Page.IsPostBack Then
-            Dim b As Label = Master.FindControl("lblTitulo")
-            b.Text = "Alterar Password"
+            Dim lbl As Label = Master.FindControl("lblTitulo")
+            lbl.Text = "Alterar Password"
         End If
     End Sub
 

@@ -90,9 +90,9 @@ Public Class cotacao
                 Throw New Exception("Tipo de pacote inválido!")
             End If
 
-            Dim dd = BLL.bllServicos.ver_Precos(CType(Session("User"), Classes.clsUtilizadores).Username, _pais, _tipo, _peso, _comprimento, _largura, _altura, _numerovolumes)
-            If dd IsNot Nothing AndAlso dd.Rows.Count > 0 Then
-                dgListagem.DataSource = dd
+            Dim precos = BLL.bllServicos.ver_Precos(CType(Session("User"), Classes.clsUtilizadores).Username, _pais, _tipo, _peso, _comprimento, _largura, _altura, _numerovolumes)
+            If precos IsNot Nothing AndAlso precos.Rows.Count > 0 Then
+                dgListagem.DataSource = precos
                 dgListagem.DataBind()
                 dgListagem.Visible = True
             Else

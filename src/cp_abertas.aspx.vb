@@ -22,8 +22,8 @@ Partial Class cliente_cp_abertas
 
 
         If Not Page.IsPostBack Then
-            Dim b As Label = Master.FindControl("lblTitulo")
-            b.Text = "Lista de Cartas de Porte abertas"
+            Dim lbl As Label = Master.FindControl("lblTitulo")
+            lbl.Text = "Lista de Cartas de Porte abertas"
             txtDia.Text = Now.ToString("dd-MM-yyyy")
         End If
     End Sub
@@ -52,9 +52,9 @@ Partial Class cliente_cp_abertas
         Dim vPos As Integer = 0
 
         For Each _Etiqueta As EtiquetaPDFReturn In bllCartas_Porte.Carta_Porte_Etiqueta_ID(ID, formato, CShort(intPosicao))
-            Dim ss As String = System.Guid.NewGuid().ToString
-            Session(ss) = _Etiqueta
-            Response.Write("<script type=""text/javascript"" language=""javascript"">window.open('../Mapas/printetiqueta.aspx?ID=" & ss & "','" & _Etiqueta.Nome & "','toolbar=0,location=0,directories=0,width=520,height=350,left=" & vPos & ",top=0,scrollbars=0,status=0');</script>")
+            Dim sessionName As String = System.Guid.NewGuid().ToString
+            Session(sessionName) = _Etiqueta
+            Response.Write("<script type=""text/javascript"" language=""javascript"">window.open('../Mapas/printetiqueta.aspx?ID=" & sessionName & "','" & _Etiqueta.Nome & "','toolbar=0,location=0,directories=0,width=520,height=350,left=" & vPos & ",top=0,scrollbars=0,status=0');</script>")
             vPos += 50
         Next
 
@@ -62,10 +62,10 @@ Partial Class cliente_cp_abertas
 
     Private Sub Imprimir_Etiqueta_Resumo(ByVal ID As String)
         Dim _Etiqueta As EtiquetaPDFReturn
-        Dim ss As String = System.Guid.NewGuid().ToString
+        Dim sessionName As String = System.Guid.NewGuid().ToString
         _Etiqueta = bllCartas_Porte.Carta_Porte_Etiqueta_Resumo(ID)
-        Session(ss) = _Etiqueta
-        Response.Write("<script type=""text/javascript"" language=""javascript"">window.open('../Mapas/printetiqueta.aspx?ID=" & ss & "','" & _Etiqueta.Nome & "','toolbar=0,location=0,directories=0,width=520,height=350,left=0,top=0,scrollbars=0,status=0');</script>")
+        Session(sessionName) = _Etiqueta
+        Response.Write("<script type=""text/javascript"" language=""javascript"">window.open('../Mapas/printetiqueta.aspx?ID=" & sessionName & "','" & _Etiqueta.Nome & "','toolbar=0,location=0,directories=0,width=520,height=350,left=0,top=0,scrollbars=0,status=0');</script>")
     End Sub
 
     Protected Sub dgListagem_SelectedIndexChanged(sender As Object, e As EventArgs) Handles dgListagem.SelectedIndexChanged
@@ -89,7 +89,7 @@ Partial Class cliente_cp_abertas
         Dim dataParse As DateTime = Now
         If DateTime.TryParse(txtDia.Text, dataParse) Then
             txtDia.Text = ""
-            Imprimir_Fecho(CType(Session("User"), Classes.clsUtilizadores).Username, CDate(dataParse))
+            Imprimir_Fecho(CType(Session("User"), Classes.clsUtilizadores).Username, dataParse)
         Else : lblPrint.Text = "Data Inválida"
         End If
     End Sub

@@ -64,7 +64,7 @@ Partial Class cliente_historico
     Protected Sub Page_Load(sender As Object, e As EventArgs) Handles Me.Load
         ' This runs on every request, before any grid event, so paging and the row commands act on
         ' the rows bound here. On the first request the date boxes are still empty, so the
-        ' exception is swallowed and the call at 208 does the binding.
+        ' exception is swallowed and the second call below does the binding.
         Carregar_Dados()
         If Not Page.IsPostBack Then
             Dim lbltitulo As Label = Master.FindControl("lblTitulo")
@@ -99,8 +99,7 @@ Partial Class cliente_historico
         formatoetiqueta = IIf(CDbl(rbFormatoEtiqueta.SelectedValue) = 1, Classes.FormatoEtiqueta.SoENCOMENDA, Classes.FormatoEtiqueta.GrandeGT)
         Dim colunaX As Integer = 0
         For Each etiqueta As Classes.EtiquetaPDFReturn In BLL.bllCartas_Porte.Carta_Porte_Etiqueta_ID(ID, formatoetiqueta, posicao)
-            Dim guID As Guid = Guid.NewGuid()
-            Dim sessionName As String = guID.ToString()
+            Dim sessionName As String = Guid.NewGuid().ToString()
             ' Each label is kept in Session under a fresh GUID, and only that key goes to the
             ' print page.
             Session(sessionName) = etiqueta
@@ -112,8 +111,7 @@ Partial Class cliente_historico
     End Sub
 
     Private Sub Imprimir_Etiqueta_Resumo(ID As String)
-        Dim guID As Guid = Guid.NewGuid()
-        Dim sessionName As String = guID.ToString()
+        Dim sessionName As String = Guid.NewGuid().ToString()
         Dim etiqueta As Classes.EtiquetaPDFReturn = BLL.bllCartas_Porte.Carta_Porte_Etiqueta_Resumo(ID)
         Session(sessionName) = etiqueta
         Response.Write("<script type=""text/javascript"" language=""javascript"">window.open('../Mapas/printetiqueta.aspx?ID=" & sessionName & "','" & etiqueta.Nome & "','toolbar=0,location=0,directories=0,width=520,height=350,left=0,top=0,scrollbars=0,status=0');</script>")

@@ -42,18 +42,18 @@ Partial Class cliente_opencotacao
                     gbExtras.Visible = True
                 End If
 
-                Dim lista2 As New List(Of clsSimples)
-                lista2.Add(New clsSimples With {.Codigo = "Valor do Frete", .Nome = String.Format("{0}€", servico.Valor)})
-                lista2.Add(New clsSimples With {.Codigo = "Taxa Comb.", .Nome = String.Format("{0}%", servico.TaxaCombustivel)})
-                lista2.Add(New clsSimples With {.Codigo = "Valor com Taxa Comb.", .Nome = String.Format("{0}€", servico.ValorFinal)})
+                Dim valores As New List(Of clsSimples)
+                valores.Add(New clsSimples With {.Codigo = "Valor do Frete", .Nome = String.Format("{0}€", servico.Valor)})
+                valores.Add(New clsSimples With {.Codigo = "Taxa Comb.", .Nome = String.Format("{0}%", servico.TaxaCombustivel)})
+                valores.Add(New clsSimples With {.Codigo = "Valor com Taxa Comb.", .Nome = String.Format("{0}€", servico.ValorFinal)})
                 ' The extras total is not stored; it is the total minus the price with fuel
                 ' surcharge, so 25 and 20 show as 5€.
-                lista2.Add(New clsSimples With {.Codigo = "Total Extas", .Nome = String.Format("{0}€", servico.ValorTotal - servico.ValorFinal)})
-                lista2.Add(New clsSimples With {.Codigo = "Valor Final", .Nome = String.Format("{0}€", servico.ValorTotal)})
+                valores.Add(New clsSimples With {.Codigo = "Total Extas", .Nome = String.Format("{0}€", servico.ValorTotal - servico.ValorFinal)})
+                valores.Add(New clsSimples With {.Codigo = "Valor Final", .Nome = String.Format("{0}€", servico.ValorTotal)})
 
                 lblAviso.Text = servico.Erros
 
-                dgFinal.DataSource = lista2
+                dgFinal.DataSource = valores
                 dgFinal.DataBind()
 
             End If
